@@ -15,9 +15,8 @@ Public Class AppSecurity
         If System.IO.Directory.Exists(MyPath & "\Content") Then
             For Each item As String In System.IO.Directory.GetFiles(MyPath & "\Content")
 
-                ' Only top-level files ending in lowercase ".html" count. Subfolders and ".HTML"
-                ' are skipped.
-                If item.EndsWith(".html") Then
+                ' Only top-level files ending in ".html", in any case, count. Subfolders are skipped.
+                If item.EndsWith(".html", StringComparison.OrdinalIgnoreCase) Then
                     returnableString.Add(item)
                 End If
 
@@ -30,9 +29,8 @@ Public Class AppSecurity
     End Function
 
     Public Sub ParseFile(ByVal file As String)
-        Dim Name As String = file.Split("\"c).Last.Split("."c).First
+        Dim Name As String = System.IO.Path.GetFileNameWithoutExtension(file)
         MyMain.ListBox1.Items.Add(Name)
-        ' Files with the same name all appear in the list, but only the first path is kept.
         If Not (Data.DicoFileAndContent.ContainsKey(Name)) Then
             Data.DicoFileAndContent.Add(Name, file)
         End If
