@@ -83,7 +83,8 @@ Public Class MainTests
     Public Sub ChoosingEachPageNavigatesWithoutError()
         Dim m = NewMain(Nothing, "Cours.1.html", "Cours.2.html")
         For i As Integer = 0 To m.ListBox1.Items.Count - 1
-            Assert.Empty(Dialogs(Sub() m.ListBox1.SelectedIndex = i))
+            Dim index As Integer = i
+            Assert.Empty(Dialogs(Sub() m.ListBox1.SelectedIndex = index))
         Next
     End Sub
 
