@@ -21,7 +21,6 @@ Class FormSkin : Inherits ContainerControl
     Private _BorderColor As Color = Color.FromArgb(53, 58, 60)
     Private _FlatColor As Color = Color.FromArgb(35, 168, 109)
     Private _HeaderColor As Color = Color.FromArgb(45, 47, 49)
-    Private _HeaderMaximize As Boolean = False
 
     Property BaseColor As Color
         Get
@@ -63,14 +62,7 @@ Class FormSkin : Inherits ContainerControl
         End Set
     End Property
 
-    Property HeaderMaximize As Boolean
-        Get
-            Return _HeaderMaximize
-        End Get
-        Set(value As Boolean)
-            _HeaderMaximize = value
-        End Set
-    End Property
+    Property HeaderMaximize As Boolean = False
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         MyBase.OnMouseDown(e)
