@@ -22,21 +22,21 @@ Class FlatTreeView : Inherits TreeView
 
     Protected Overrides Sub OnDrawNode(ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs)
         Try
+            State = e.State
             Dim rect As Rectangle = New Rectangle(e.Bounds.Location.X, e.Bounds.Location.Y, e.Bounds.Width, e.Bounds.Height)
-            Select Case State
-                Case TreeNodeStates.Default
-                    e.Graphics.FillRectangle(Brushes.Red, rect)
-                    e.Graphics.DrawString(e.Node.Text, New Font("Segoe UI", 8), Brushes.LimeGreen, New Rectangle(rect.X + 2, rect.Y + 2, rect.Width, rect.Height), NearSF)
-                    Invalidate()
-                Case TreeNodeStates.Checked
-                    e.Graphics.FillRectangle(Brushes.Green, rect)
-                    e.Graphics.DrawString(e.Node.Text, New Font("Segoe UI", 8), Brushes.Black, New Rectangle(rect.X + 2, rect.Y + 2, rect.Width, rect.Height), NearSF)
-                    Invalidate()
-                Case TreeNodeStates.Selected
-                    e.Graphics.FillRectangle(Brushes.Green, rect)
-                    e.Graphics.DrawString(e.Node.Text, New Font("Segoe UI", 8), Brushes.Black, New Rectangle(rect.X + 2, rect.Y + 2, rect.Width, rect.Height), NearSF)
-                    Invalidate()
-            End Select
+            Using NodeFont As New Font("Segoe UI", 8)
+                Select Case State
+                    Case TreeNodeStates.Default
+                        e.Graphics.FillRectangle(Brushes.Red, rect)
+                        e.Graphics.DrawString(e.Node.Text, NodeFont, Brushes.LimeGreen, New Rectangle(rect.X + 2, rect.Y + 2, rect.Width, rect.Height), NearSF)
+                    Case TreeNodeStates.Checked
+                        e.Graphics.FillRectangle(Brushes.Green, rect)
+                        e.Graphics.DrawString(e.Node.Text, NodeFont, Brushes.Black, New Rectangle(rect.X + 2, rect.Y + 2, rect.Width, rect.Height), NearSF)
+                    Case TreeNodeStates.Selected
+                        e.Graphics.FillRectangle(Brushes.Green, rect)
+                        e.Graphics.DrawString(e.Node.Text, NodeFont, Brushes.Black, New Rectangle(rect.X + 2, rect.Y + 2, rect.Width, rect.Height), NearSF)
+                End Select
+            End Using
         Catch ex As Exception
             ' Drawing errors show in a message box instead of propagating.
             MsgBox(ex.Message)
@@ -58,8 +58,10 @@ Class FlatTreeView : Inherits TreeView
             .PixelOffsetMode = PixelOffsetMode.HighQuality
             .TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
             .Clear(BackColor)
-            .FillRectangle(New SolidBrush(_BaseColor), InnerRect)
-            .DrawString(Text, New Font("Segoe UI", 8), Brushes.Black, New Rectangle(Bounds.X + 2, Bounds.Y + 2, Bounds.Width, Bounds.Height), NearSF)
+            Using BaseBrush As New SolidBrush(_BaseColor), TextFont As New Font("Segoe UI", 8)
+                .FillRectangle(BaseBrush, InnerRect)
+                .DrawString(Text, TextFont, Brushes.Black, New Rectangle(Bounds.X + 2, Bounds.Y + 2, Bounds.Width, Bounds.Height), NearSF)
+            End Using
         End With
 
         ' Paint handlers draw on e.Graphics before the bitmap is copied, so the bitmap covers

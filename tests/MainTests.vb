@@ -131,4 +131,29 @@ Public Class MainTests
         Raise(m.FormSkin1, "OnMouseDoubleClick", header)
         Assert.Equal(FormWindowState.Normal, m.WindowState)
     End Sub
+
+    <Fact>
+    Public Sub TreeViewDrawsEachNodeByItsStateWithoutEndlessRepaint()
+        ' FlatTreeView is on no form: drawn here by hand, then shown on a form of its own.
+        Dim tree As New FlatTreeView With {.Dock = DockStyle.Fill}
+        Dim node As TreeNode = tree.Nodes.Add("Page1")
+        tree.Nodes.Add("Page2")
+        Using b As New Bitmap(40, 20), g As Graphics = Graphics.FromImage(b)
+            Raise(tree, "OnDrawNode", New DrawTreeNodeEventArgs(g, node, New Rectangle(0, 0, 40, 20), TreeNodeStates.Default))
+            Assert.Equal(Color.Red.ToArgb(), b.GetPixel(0, 0).ToArgb())
+            Raise(tree, "OnDrawNode", New DrawTreeNodeEventArgs(g, node, New Rectangle(0, 0, 40, 20), TreeNodeStates.Selected))
+            Assert.Equal(Color.Green.ToArgb(), b.GetPixel(0, 0).ToArgb())
+        End Using
+        ' Drawing a node asks for no new paint, so a shown tree draws its nodes a few times, not on and on.
+        Dim draws As Integer
+        AddHandler tree.DrawNode, Sub() draws += 1
+        Dim f As New Form()
+        f.Controls.Add(tree)
+        Dim closer As New Timer With {.Interval = 500}
+        AddHandler closer.Tick, Sub() f.Close()
+        closer.Start()
+        Application.Run(f)
+        closer.Dispose()
+        Assert.InRange(draws, 1, 10)
+    End Sub
 End Class
