@@ -3,7 +3,8 @@ Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
-''' Each job run through Main as the program builds it, with a Content folder beside the program.
+''' What the program does, each part run through Main as the program builds it, with a Content
+''' folder beside the program.
 ''' </summary>
 Public Class MainTests
     Private Shared ReadOnly Content As String = Path.Combine(Path.GetDirectoryName(GetType(Main).Assembly.Location), "Content")
